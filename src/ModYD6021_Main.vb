@@ -296,6 +296,15 @@ Module ModYD6021_Main
             Exit Function
         End If
 
+        With gobjTenpo
+            Call .psb構造体内容初期化()
+            .mudtTENPO(0).mintKAISYA = gintIni会社
+            .mudtTENPO(0).mintTENPO = intNm
+            If .fnc店舗_get() = True Then
+                fncTenpo_Nm_Get = .mudtTENPO(0).mstrNM
+            End If
+        End With
+
     End Function
 #End Region
 

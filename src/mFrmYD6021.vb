@@ -42,6 +42,27 @@ Partial Public Class mFrmYD6021
     Public Shared Sub Main()
         ' The main form is tiny, disabled and kept off the taskbar. Application.Run keeps the
         ' message loop alive while Shown opens the entry form.
+        ' FormClosed releases the shared objects, so each start makes them anew here.
+        gobjCommDB = New clsCommDB.mclsCommDB
+        gobjSNAME = New clsSNAME.mclsSNAME
+        gobjSystm = New clsSYSTM.mclsSYSTM
+        gobjTenpo = New clsTENPO.mclsTENPO
+        gobjBunri = New clsBUNRI.mclsBUNRI
+        gobjDBnri = New clsDBNRI.mclsDBNRI
+        gobjTanto = New clsTANTO.mclsTANTO
+        gobjSiire = New clsSIIRE.mclsSIIRE
+        gFrmMs_Get = New frmMASTER_GET.mFrmM501_MasterGet
+        gFrm集計明細 = New Frm集計明細.mFrm集計明細
+        gFrmプリント範囲 = New Frmプリント範囲.mFrmプリント範囲
+        ReDim gudt項目Data(23)
+        ReDim gudtCommandData(5)
+        ReDim gudtチェックボックス項目Data(2)
+        ReDim gudtラジオボックス項目Data(3)
+        ReDim gudt帳票ヘッダー項目Data(4)
+        gdtbMain = New DataTable
+        gdtbSub = New DataTable
+        gdtbSNAME = New DataTable
+        gdtbSyohn_H = New DataTable
         System.Windows.Forms.Application.Run(New mFrmYD6021)
     End Sub
 

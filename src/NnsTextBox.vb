@@ -1,0 +1,10 @@
+Namespace Global.NnsTextBox
+
+    ''' <summary>
+    ''' SKELETON
+    ''' </summary>
+    Public Class NnsTextBox
+        Inherits TextBox
+    End Class
+
+End Namespace

@@ -1,0 +1,6 @@
+''' <summary>
+''' SKELETON
+''' </summary>
+Public Class mFrmRptPrint
+    Inherits Form
+End Class
