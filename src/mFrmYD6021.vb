@@ -276,6 +276,8 @@ Partial Public Class mFrmYD6021
     ''' definitions read in Load, and shown modally, and closing it ends the program.
     ''' </summary>
     Private Sub FrmYD6021_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        ' Load closes the form on a broken definition file; Mono still raises Shown for it afterwards.
+        If Me.IsDisposed Then Exit Sub
         '---ハンドル設定
         With gFrmプリント範囲
             '戻るイベント

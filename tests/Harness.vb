@@ -1,0 +1,127 @@
+Imports System.IO
+Imports System.Threading
+Imports Mono.Data.Sqlite
+Imports YD6021.ModYD6021_Main
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the real program (mFrmYD6021.Main) on its own UI thread in this folder, which is its start-up folder,
+''' with fresh settings and database, and drives its forms from that thread.
+''' </summary>
+Public Module Harness
+    Public ReadOnly StartDir As String = AppDomain.CurrentDomain.BaseDirectory
+    Public ReadOnly Shift_JIS As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
+    Public ReadOnly DefinitionFile As String = Path.Combine(StartDir, "INI", "YD6021_払出大分類一覧表.xml")
+    Public ReadOnly SettingsFile As String = Path.Combine(StartDir, "INI", "初期設定.xml")
+    Private mthrUI As Thread
+
+    ''' <summary>Fresh settings file and database; the definition file is removed unless its text is given.</summary>
+    Public Sub ResetFiles(Optional strDefinition As String = Nothing)
+        Directory.CreateDirectory(Path.Combine(StartDir, "DB"))
+        File.Copy(Path.Combine(StartDir, "seed", "初期設定.xml"), SettingsFile, True)
+        File.Delete(DefinitionFile)
+        If strDefinition IsNot Nothing Then File.WriteAllText(DefinitionFile, strDefinition, Shift_JIS)
+        Dim strDB As String = Path.Combine(StartDir, "DB", "YD6021.db")
+        File.Delete(strDB)
+        Using cnn As New SqliteConnection("Data Source=" & strDB)
+            cnn.Open()
+            For Each strFile In {"schema.sql", "sample_data.sql"}
+                Using cmd As New SqliteCommand(File.ReadAllText(Path.Combine(StartDir, "seed", strFile)), cnn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>Starts the program as Main does and waits for the entry form.</summary>
+    Public Sub Start(Optional strDefinition As String = Nothing)
+        ResetFiles(strDefinition)
+        mthrUI = New Thread(AddressOf YD6021.mFrmYD6021.Main)
+        mthrUI.SetApartmentState(ApartmentState.STA)
+        mthrUI.Start()
+        WaitUntil(Function() gFrmプリント範囲 IsNot Nothing AndAlso gFrmプリント範囲.Visible, "the entry form")
+    End Sub
+
+    ''' <summary>True when the program's UI thread has ended within the time.</summary>
+    Public Function Ended(Optional intMs As Integer = 10000) As Boolean
+        Return mthrUI.Join(intMs)
+    End Function
+
+    Public Sub WaitUntil(fnc As Func(Of Boolean), strWhat As String, Optional intMs As Integer = 20000)
+        Dim sw = Stopwatch.StartNew()
+        Do Until fnc()
+            If sw.ElapsedMilliseconds > intMs Then Throw New TimeoutException("waiting for " & strWhat)
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>Runs code on the program's UI thread and returns its result.</summary>
+    Public Function UI(Of T)(fnc As Func(Of T)) As T
+        Return CType(gFrmプリント範囲.Invoke(fnc), T)
+    End Function
+
+    Public Sub UI(act As Action)
+        gFrmプリント範囲.Invoke(act)
+    End Sub
+
+    ''' <summary>Presses a function key (1-24) on the entry form without waiting; the event is set when it returns.</summary>
+    Public Function Press(intKey As Integer) As ManualResetEvent
+        Dim ev As New ManualResetEvent(False)
+        Dim frm = gFrmプリント範囲
+        frm.BeginInvoke(New Action(Sub()
+                                       Try
+                                           CObj(frm).subFkey_Press(intKey)
+                                       Finally
+                                           ev.Set()
+                                       End Try
+                                   End Sub))
+        Return ev
+    End Function
+
+    ''' <summary>Waits for an open form that matches, then runs the action on it on the UI thread.</summary>
+    Public Sub Answer(fnc As Func(Of Form, Boolean), act As Action(Of Form), Optional intMs As Integer = 20000)
+        Dim frm As Form = Nothing
+        WaitUntil(Function()
+                      Try
+                          frm = Application.OpenForms.Cast(Of Form)().ToArray().FirstOrDefault(Function(f) f.Visible AndAlso f.IsHandleCreated AndAlso fnc(f))
+                      Catch ex As InvalidOperationException
+                          ' the list changed while it was read: read it again
+                      End Try
+                      Return frm IsNot Nothing
+                  End Function, "a dialog", intMs)
+        frm.Invoke(New Action(Sub() act(frm)))
+    End Sub
+
+    ''' <summary>Answers the save dialog with a file name, or cancels it when the name is Nothing.</summary>
+    Public Sub AnswerFileDialog(strFile As String)
+        Answer(Function(f) f.GetType().Name = "DialogForm",
+               Sub(f)
+                   Dim cmb = f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType() Is GetType(ComboBox))
+                   If strFile Is Nothing Then
+                       f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Cancel").PerformClick()
+                   Else
+                       cmb.Text = strFile
+                       f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                   End If
+               End Sub)
+    End Sub
+
+    ''' <summary>The text of a message box (Mono's message box form keeps it in msgbox_text).</summary>
+    Public Function MessageBoxText(frm As Form) As String
+        Return CStr(frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm))
+    End Function
+
+    ''' <summary>The message line of the function-key panel.</summary>
+    Public Function MessageLine() As String
+        Return UI(Function() gFrmプリント範囲.CntFP.mcntFPstrMsg)
+    End Function
+
+    ''' <summary>Ends the program with F1 if it still runs.</summary>
+    Public Sub [Stop]()
+        If mthrUI IsNot Nothing AndAlso mthrUI.IsAlive AndAlso gFrmプリント範囲 IsNot Nothing Then
+            Press(1)
+        End If
+        If mthrUI IsNot Nothing Then mthrUI.Join(10000)
+    End Sub
+End Module
