@@ -1052,10 +1052,10 @@ Public Class RptYD6021_Out
                             dtbTitle.Rows.Add(dtrow)
                         End If
 
-                        ' This check is independent of the block above. A flag of 10 together with
-                        ' a processing store other than 99999 adds two store rows with the same
+                        ' This check is independent of the block above. A flag of 10 or 11 together
+                        ' with a processing store other than 99999 adds two store rows with the same
                         ' POSY.
-                        If (.gudt項目Data(I).mintFlag = 10 Or .gudt項目Data(I).mintFlag = 10) Then
+                        If (.gudt項目Data(I).mintFlag = 10 Or .gudt項目Data(I).mintFlag = 11) Then
                             intJ = intJ + 1
                             dtrow = dtbTitle.NewRow
                             dtrow.Item("POSY") = .gudt項目Data(I).mintPosY
