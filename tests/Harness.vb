@@ -34,6 +34,18 @@ Public Module Harness
         End Using
     End Sub
 
+    ''' <summary>Reads the program's database directly.</summary>
+    Public Function Query(strSQL As String) As DataTable
+        Dim dt As New DataTable
+        Using cnn As New SqliteConnection("Data Source=" & Path.Combine(StartDir, "DB", "YD6021.db"))
+            cnn.Open()
+            Using da As New SqliteDataAdapter(strSQL, cnn)
+                da.Fill(dt)
+            End Using
+        End Using
+        Return dt
+    End Function
+
     ''' <summary>Starts the program as Main does and waits for the entry form.</summary>
     Public Sub Start(Optional strDefinition As String = Nothing)
         ResetFiles(strDefinition)
