@@ -302,6 +302,7 @@ Namespace Global.Frmプリント範囲
                     If fncPick(s) Then                      '自由選択: Enter かクリックで一覧
                         mtxtFrom(s).Text = "自由選択"
                         mtxtFrom(s).ReadOnly = True
+                        mtxtFrom(s).Width = 80
                     End If
                     mtxtFrom(s).Location = New Point(.mintPosX + 130, .mintPosY)
                     mlblKara(s).SetBounds(mtxtFrom(s).Right + 4, .mintPosY + 3, 22, 20)
