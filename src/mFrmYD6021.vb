@@ -241,6 +241,8 @@ Partial Public Class mFrmYD6021
         '［XML］読込 「開く」
         '---------------------------------------
         subXml_画面定義_Read()
+        ' A broken definition file has closed this form, and FormClosed has released the shared objects.
+        If Me.IsDisposed Then Exit Sub
 
         ' The period start and closing day come from this company's system master and go to the
         ' date helper that subDate_SET uses.
@@ -1674,8 +1676,9 @@ PExit:
                     ' The staff number entered on the print-range form is copied back before both
                     ' forms close, so FormClosed stores it.
                     glngIni担当者 = .glngIni担当者
+                    ' Closing the entry form ends its ShowDialog; Shown then closes this form (Mono loses
+                    ' the end of the program when this form is closed inside that dialog).
                     .Close()
-                    Call Me.Close()
 
                 Case 5      'F5表示        
                     If fnc実行条件チェック() = True Then

@@ -53,6 +53,8 @@ Public Module Harness
         mthrUI.SetApartmentState(ApartmentState.STA)
         mthrUI.Start()
         WaitUntil(Function() gFrmプリント範囲 IsNot Nothing AndAlso gFrmプリント範囲.Visible, "the entry form")
+        ' Mono may run an invoked call before the form's Load; the groups are placed at the end of Load.
+        WaitUntil(Function() UI(Function() gFrmプリント範囲.chk1_1.Parent IsNot Nothing), "the entry form's Load")
     End Sub
 
     ''' <summary>True when the program's UI thread has ended within the time.</summary>
@@ -83,7 +85,7 @@ Public Module Harness
         Dim frm = gFrmプリント範囲
         frm.BeginInvoke(New Action(Sub()
                                        Try
-                                           CObj(frm).subFkey_Press(intKey)
+                                           frm.subFkey_Press(intKey)
                                        Finally
                                            ev.Set()
                                        End Try
