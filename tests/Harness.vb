@@ -79,18 +79,46 @@ Public Module Harness
         gFrmプリント範囲.Invoke(act)
     End Sub
 
-    ''' <summary>Presses a function key (1-24) on the entry form without waiting; the event is set when it returns.</summary>
-    Public Function Press(intKey As Integer) As ManualResetEvent
+    ''' <summary>Runs code on the UI thread without waiting (it may open a dialog); the event is set when it returns.</summary>
+    Public Function BeginUI(act As Action) As ManualResetEvent
         Dim ev As New ManualResetEvent(False)
-        Dim frm = gFrmプリント範囲
-        frm.BeginInvoke(New Action(Sub()
-                                       Try
-                                           frm.subFkey_Press(intKey)
-                                       Finally
-                                           ev.Set()
-                                       End Try
-                                   End Sub))
+        gFrmプリント範囲.BeginInvoke(New Action(Sub()
+                                                   Try
+                                                       act()
+                                                   Finally
+                                                       ev.Set()
+                                                   End Try
+                                               End Sub))
         Return ev
+    End Function
+
+    ''' <summary>Presses a function key (1-24) on the entry form without waiting.</summary>
+    Public Function Press(intKey As Integer) As ManualResetEvent
+        Dim frm = gFrmプリント範囲
+        Return BeginUI(Sub() frm.subFkey_Press(intKey))
+    End Function
+
+    ''' <summary>Clicks a control as the user would (without waiting).</summary>
+    Public Function Click(ctl As Control) As ManualResetEvent
+        Return BeginUI(Sub() ctl.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty}))
+    End Function
+
+    ''' <summary>Text of the default definition file with one line's flag changed (e.g. Xml店舗 to 0011).</summary>
+    Public Function DefinitionWithFlag(strElement As String, strFlag As String) As String
+        Dim xml As New Xml.XmlDocument
+        xml.Load(New StringReader(DefaultDefinition()))
+        Dim node = xml.DocumentElement(strElement)
+        Dim f() As String = node.InnerText.Split(","c)
+        f(2) = strFlag
+        node.InnerText = String.Join(",", f)
+        Return xml.OuterXml
+    End Function
+
+    ''' <summary>The definition file as the program writes it when it is missing.</summary>
+    Public Function DefaultDefinition() As String
+        Start()
+        [Stop]()
+        Return File.ReadAllText(DefinitionFile, Shift_JIS)
     End Function
 
     ''' <summary>Waits for an open form that matches, then runs the action on it on the UI thread.</summary>
