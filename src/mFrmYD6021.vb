@@ -40,8 +40,8 @@ Partial Public Class mFrmYD6021
     '############################################################################
     <System.STAThread()> _
     Public Shared Sub Main()
-        ' The main form is tiny, disabled and kept off the taskbar. Application.Run keeps the
-        ' message loop alive while Shown opens the entry form.
+        ' The main form is tiny and kept off the taskbar (not disabled: Mono does not close a disabled
+        ' form). Application.Run keeps the message loop alive while Shown opens the entry form.
         ' FormClosed releases the shared objects, so each start makes them anew here.
         gobjCommDB = New clsCommDB.mclsCommDB
         gobjSNAME = New clsSNAME.mclsSNAME
