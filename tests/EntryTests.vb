@@ -97,9 +97,9 @@ Public Class EntryTests
             AnswerFileDialog(strCsv)
             Assert.True(ev.WaitOne(30000))
             ev = Press(5)
-            Answer(Function(f) TypeOf f Is YD6021.mFrmRptPrint AndAlso f.Controls.Count > 0,
+            Answer(Function(f) ViewerDocument(f) IsNot Nothing,
                    Sub(f)
-                       strTexts = CType(f.Controls.Find("Viewer1", True)(0), DataDynamics.ActiveReports.Viewer).Document.Pages(0).Texts
+                       strTexts = ViewerDocument(f).Pages(0).Texts
                        f.Close()
                    End Sub)
             Assert.True(ev.WaitOne(30000))

@@ -53,8 +53,9 @@ Public Module Harness
         mthrUI.SetApartmentState(ApartmentState.STA)
         mthrUI.Start()
         WaitUntil(Function() gFrmプリント範囲 IsNot Nothing AndAlso gFrmプリント範囲.Visible, "the entry form")
-        ' Mono may run an invoked call before the form's Load; the groups are placed at the end of Load.
-        WaitUntil(Function() UI(Function() gFrmプリント範囲.chk1_1.Parent IsNot Nothing), "the entry form's Load")
+        ' Mono may run an invoked call in the middle of the form's Load: wait until Shown (Mono's shown_raised).
+        Dim fld = GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        WaitUntil(Function() UI(Function() CBool(fld.GetValue(gFrmプリント範囲))), "the entry form's Shown")
     End Sub
 
     ''' <summary>True when the program's UI thread has ended within the time.</summary>
@@ -152,6 +153,13 @@ Public Module Harness
     ''' <summary>The text of a message box (Mono's message box form keeps it in msgbox_text).</summary>
     Public Function MessageBoxText(frm As Form) As String
         Return CStr(frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm))
+    End Function
+
+    ''' <summary>The pages of a report preview window once it shows them, else Nothing.</summary>
+    Public Function ViewerDocument(frm As Form) As DataDynamics.ActiveReports.Document
+        If Not TypeOf frm Is YD6021.mFrmRptPrint Then Return Nothing
+        Dim ctl = frm.Controls.Find("Viewer1", True)
+        Return If(ctl.Length = 0, Nothing, CType(ctl(0), DataDynamics.ActiveReports.Viewer).Document)
     End Function
 
     ''' <summary>The message line of the function-key panel.</summary>

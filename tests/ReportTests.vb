@@ -14,9 +14,9 @@ Public Class ReportTests
     Private Function Preview() As List(Of Page)
         Dim pages As List(Of Page) = Nothing
         Dim ev = Press(5)
-        Answer(Function(f) TypeOf f Is YD6021.mFrmRptPrint AndAlso f.Controls.Count > 0,
+        Answer(Function(f) ViewerDocument(f) IsNot Nothing,
                Sub(f)
-                   pages = CType(f.Controls.Find("Viewer1", True)(0), Viewer).Document.Pages
+                   pages = ViewerDocument(f).Pages
                    f.Close()
                End Sub)
         Assert.True(ev.WaitOne(30000))

@@ -14,13 +14,13 @@ Public Class StartTests
             For Each strName In {"払出部署", "基準年月", "基準日付", "大分類", "払出店舗"}
                 Assert.Contains(strName, strShown)
             Next
-            Assert.True(UI(Function() gFrmプリント範囲.chk1_1.Checked And gFrmプリント範囲.chk1_2.Checked And gFrmプリント範囲.chk1_3.Checked And gFrmプリント範囲.rbn2_3.Checked))
+            Assert.True(UI(Function() gFrmプリント範囲.chk1_1.Checked And gFrmプリント範囲.chk1_2.Checked And gFrmプリント範囲.chk1_3.Checked And gFrmプリント範囲.rbn2_3.Checked), "boxes ticked, 月次 chosen")
             Assert.Equal("部署別,店舗別,全店合計", UI(Function() String.Join(",", {gFrmプリント範囲.chk1_1.Text, gFrmプリント範囲.chk1_2.Text, gFrmプリント範囲.chk1_3.Text})))
             Assert.Equal({1, 3, 5, 6, 7, 8, 13, 17}, Enumerable.Range(1, 24).Where(Function(k) gFrmプリント範囲.CntFP.mcntFPintF_FUNC(k)).ToArray())
         Finally
             [Stop]()
         End Try
-        Assert.True(Ended())
+        Assert.True(Ended(), "the program ends at F1")
     End Sub
 
     <Fact>

@@ -5,7 +5,7 @@ cd "$(dirname "$0")"
 dotnet build -nologo -v q YD6021.Tests.vbproj || exit 1
 cd bin/Debug/net48
 rm -f results.xml
-MONO_IOMAP=all xvfb-run -a mono xunit.console.exe YD6021.Tests.dll -noappdomain -parallel none -xml results.xml
+MONO_IOMAP=all timeout 900 xvfb-run -a mono xunit.console.exe YD6021.Tests.dll -noappdomain -parallel none -xml results.xml
 rc=$?
 [ -f results.xml ] || { echo "0 passed, 1 failed"; exit 1; }
 python3 - <<'PY'
