@@ -1534,9 +1534,12 @@ PExit:
             Case 16
                 rowFind("DKEI16") = CDec(rowFind("DKEI16")) + gItemData.decDkei
                 rowFind("KOSU16") = CDec(rowFind("KOSU16")) + gItemData.decKosu
-            Case Else
+            Case 17
                 rowFind("DKEI17") = CDec(rowFind("DKEI17")) + gItemData.decDkei
                 rowFind("KOSU17") = CDec(rowFind("KOSU17")) + gItemData.decKosu
+            Case Else
+                rowFind("DKEI18") = CDec(rowFind("DKEI18")) + gItemData.decDkei
+                rowFind("KOSU18") = CDec(rowFind("KOSU18")) + gItemData.decKosu
         End Select
         ' Every amount added above is also added here, so the row totals stay equal to the sum of
         ' the category columns filled for the row.
@@ -1688,6 +1691,7 @@ PExit:
                             gintPrintType = 1
                             '印刷処理
                             frmRpt.ShowDialog()
+                            frmRpt.Dispose()
                             frmRpt = Nothing
                         End If
                     End If
@@ -1703,6 +1707,7 @@ PExit:
                             gFrmプリント範囲.CntFP.Refresh()
 
                             frmRpt.ShowDialog()
+                            frmRpt.Dispose()
                             frmRpt = Nothing
 
                             If gobjCommDB.FncGET_MSG(25, 25) = True Then
@@ -1726,6 +1731,7 @@ PExit:
                             If iRet = 0 Then
                                 gintPrintType = 3
                                 frmRpt.ShowDialog()
+                                frmRpt.Dispose()
                                 frmRpt = Nothing
                             End If
                         Else

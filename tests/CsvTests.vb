@@ -7,9 +7,9 @@ Public Class CsvTests
     Private Const PERIOD As String = "IDO_DATE BETWEEN 20261126 AND 20261225"   '月次 of 2026/12/10 (締日 25)
 
     ''' <summary>Starts the program, sets the boxes, presses F8 and answers the file dialog.</summary>
-    Private Function RunF8(act As Action, Optional strFile As String = "out.csv") As String()
+    Private Function RunF8(act As Action, Optional strFile As String = "out.csv", Optional strSQL As String = Nothing) As String()
         File.Delete(mstrCsv)
-        Start()
+        Start(Nothing, strSQL)
         UI(Sub()
                gFrmプリント範囲.txt日付From.Text = "2026/12/10"
                act()
@@ -84,6 +84,20 @@ Public Class CsvTests
         Assert.True(strLines.Length > 2)
         Assert.All(strLines.Skip(2), Sub(l) Assert.Equal("99999", l.Split(","c)(2)))
         AssertSums(strLines, PERIOD & " AND DBNRI = 11 AND TENGYO BETWEEN 2 AND 3 AND TENPO >= 20")
+    End Sub
+
+    <Fact>
+    Public Sub F8_EighteenCategories_EachKeepsItsOwnColumns()
+        Dim strLines() As String
+        Try
+            strLines = RunF8(Sub()
+                             End Sub, strSQL:="INSERT INTO DBNRI VALUES (1, 15, '化粧品'), (1, 16, '医薬品'), (1, 17, '園芸'), (1, 18, '書籍');" &
+                                "INSERT INTO IDO VALUES (1, 20261210, 1, 10, 5, 30, 17, 171, 1, 100003, -1, -100), (1, 20261210, 1, 10, 5, 30, 18, 181, 1, 100003, -2, -200);")
+        Finally
+            [Stop]()
+        End Try
+        Assert.Contains(",園芸_個数,園芸_金額,書籍_個数,書籍_金額,大分類計_個数,", strLines(1))
+        AssertSums(strLines, PERIOD)
     End Sub
 
     <Fact>

@@ -16,8 +16,8 @@ Public Module Harness
     Public ReadOnly SettingsFile As String = Path.Combine(StartDir, "INI", "初期設定.xml")
     Private mthrUI As Thread
 
-    ''' <summary>Fresh settings file and database; the definition file is removed unless its text is given.</summary>
-    Public Sub ResetFiles(Optional strDefinition As String = Nothing)
+    ''' <summary>Fresh settings file and database (plus any extra SQL); the definition file is removed unless its text is given.</summary>
+    Public Sub ResetFiles(Optional strDefinition As String = Nothing, Optional strSQL As String = Nothing)
         Directory.CreateDirectory(Path.Combine(StartDir, "DB"))
         File.Copy(Path.Combine(StartDir, "seed", "初期設定.xml"), SettingsFile, True)
         File.Delete(DefinitionFile)
@@ -26,8 +26,9 @@ Public Module Harness
         File.Delete(strDB)
         Using cnn As New SqliteConnection("Data Source=" & strDB)
             cnn.Open()
-            For Each strFile In {"schema.sql", "sample_data.sql"}
-                Using cmd As New SqliteCommand(File.ReadAllText(Path.Combine(StartDir, "seed", strFile)), cnn)
+            For Each strText In {File.ReadAllText(Path.Combine(StartDir, "seed", "schema.sql")), File.ReadAllText(Path.Combine(StartDir, "seed", "sample_data.sql")), strSQL}
+                If strText Is Nothing Then Continue For
+                Using cmd As New SqliteCommand(strText, cnn)
                     cmd.ExecuteNonQuery()
                 End Using
             Next
@@ -47,8 +48,8 @@ Public Module Harness
     End Function
 
     ''' <summary>Starts the program as Main does and waits for the entry form.</summary>
-    Public Sub Start(Optional strDefinition As String = Nothing)
-        ResetFiles(strDefinition)
+    Public Sub Start(Optional strDefinition As String = Nothing, Optional strSQL As String = Nothing)
+        ResetFiles(strDefinition, strSQL)
         mthrUI = New Thread(AddressOf YD6021.mFrmYD6021.Main)
         mthrUI.SetApartmentState(ApartmentState.STA)
         mthrUI.Start()
