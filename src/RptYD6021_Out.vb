@@ -152,11 +152,11 @@ Public Class RptYD6021_Out
         ' Packs the sending store and department into the outer group key. For example, store 12
         ' and department 345 give 12 * 10000 + 345 = 120345. The largest pair, 99999 and 99999,
         ' gives 1000089999, which still fits in an Integer.
-        Me.Fields("KEY").Value = (CInt(Me.intTENPO) * 10000) + CInt(Me.intBUSYO)
+        Me.Fields("KEY").Value = (Me.intTENPO * 10000) + Me.intBUSYO
         ' Packs the receiving store and department into the inner group key. For example, store 7
         ' and department 20 give 7 * 100000 + 20 = 700020. The product is worked out in Integer
         ' before CDec, so a store code of 21475 or more overflows and throws.
-        Me.Fields("KEY_SUB").Value = CDec(CInt(Me.intATENPO) * 100000) + CInt(Me.intABUSYO)
+        Me.Fields("KEY_SUB").Value = CDec(Me.intATENPO * 100000) + Me.intABUSYO
         ' A department of 99999 marks the department total row. Its code label is hidden and its
         ' name is printed as 店舗合計 instead of being looked up.
         If intBUSYO = 99999 Then

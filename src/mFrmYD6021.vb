@@ -725,9 +725,7 @@ Partial Public Class mFrmYD6021
     ''' This relies on late-bound conversion: "1" and "0" become True and False, and padded digits
     ''' such as "062" become 62. A blank or letters in a numeric element throw.
     ''' </summary>
-    Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim intArray As Integer = intI
-
+    Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal intArray As Integer)
         gudtチェックボックス項目Data(intArray).mintFlag = strData(1)                         'Flag
         gudtチェックボックス項目Data(intArray).mstrGbxNm = strData(2)
 
@@ -779,9 +777,7 @@ Partial Public Class mFrmYD6021
 
     End Sub
 
-    Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim intArray As Integer = intI
-
+    Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal intArray As Integer)
         gudtラジオボックス項目Data(intArray).mintFlag = strData(1)                         'Flag
         gudtラジオボックス項目Data(intArray).mstrGbxNm = strData(2)
 
@@ -836,9 +832,7 @@ Partial Public Class mFrmYD6021
     ''' <summary>
     ''' The same late-bound conversion applies here; "0001" gives 1.
     ''' </summary>
-    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim intArray As Integer = intI
-
+    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intArray As Integer)
         gudt項目Data(intArray).mstrName = strData(1)                        'Name
         gudt項目Data(intArray).mintFlag = strData(2)                         'Flag
 
@@ -863,7 +857,7 @@ Partial Public Class mFrmYD6021
         End If
 
         ' Slot 16 keeps its range as text because its default upper bound is letters.
-        If intI = 16 Then
+        If intArray = 16 Then
             gudt項目Data(intArray).mstrInitFrom = strData(13)          'InitFrom
             gudt項目Data(intArray).mstrInitTo = strData(14).Trim                     'InitTo
         Else
@@ -903,9 +897,7 @@ Partial Public Class mFrmYD6021
     ''' <summary>
     ''' Elements 1–30 go to HeaderNm1–30, so a line with fewer than 31 elements throws.
     ''' </summary>
-    Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim intArray As Integer = intI
-
+    Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intArray As Integer)
         gudt帳票ヘッダー項目Data(intArray).mstrHeaderNm1 = strData(1)
         gudt帳票ヘッダー項目Data(intArray).mstrHeaderNm2 = strData(2)
         gudt帳票ヘッダー項目Data(intArray).mstrHeaderNm3 = strData(3)
