@@ -1,7 +1,7 @@
 Imports System.IO
 Imports YD6021.ModYD6021_Main
 
-''' <summary>Job 5: F8 ＣＳＶ, through the entry form's key and the program's own Out handler.</summary>
+''' <summary>F8 ＣＳＶ, through the entry form's key and the program's own Out handler.</summary>
 Public Class CsvTests
     Private ReadOnly mstrCsv As String = Path.Combine(StartDir, "out.csv")
     Private Const PERIOD As String = "IDO_DATE BETWEEN 20261126 AND 20261225"   '月次 of 2026/12/10 (締日 25)

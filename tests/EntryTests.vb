@@ -1,7 +1,7 @@
 Imports System.IO
 Imports YD6021.ModYD6021_Main
 
-''' <summary>The entry form: jobs 6 (Shift+F5), 7 (F1), 8 (Shift+F1), 9 (free selection) and the input-error rule.</summary>
+''' <summary>The entry form: Shift+F5 設定, F1 終了, Shift+F1 担当者, free selection and the input-error rule.</summary>
 Public Class EntryTests
 
     <Fact>

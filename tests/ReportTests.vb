@@ -2,7 +2,7 @@ Imports System.IO
 Imports DataDynamics.ActiveReports
 Imports YD6021.ModYD6021_Main
 
-''' <summary>Jobs 2-4: F5 表示, F6 即印字 and F7 ＰＤＦ produce report RptYD6021_Out through the program's own Out handler.</summary>
+''' <summary>F5 表示, F6 即印字 and F7 ＰＤＦ produce report RptYD6021_Out through the program's own Out handler.</summary>
 Public Class ReportTests
     Private Const PERIOD As String = "IDO_DATE BETWEEN 20261126 AND 20261225"   '月次 of 2026/12/10 (締日 25)
 

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports YD6021.ModYD6021_Main
 
-''' <summary>Job 1: the start. Load reads the settings, opens the database and the definition; Shown opens the entry form.</summary>
+''' <summary>The start: Load reads the settings, opens the database and the definition; Shown opens the entry form.</summary>
 Public Class StartTests
 
     <Fact>
