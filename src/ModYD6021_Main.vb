@@ -35,7 +35,7 @@ Module ModYD6021_Main
     Public gintIni端末 As Integer
     Public gstrIni端末名称 As String
     Public glngIni担当者 As Long
-    Public gintInt複数起動 As Integer     '0=起動無し 1=起動有り
+    Public gintIni複数起動 As Integer     '0=起動無し 1=起動有り
     Public gstrIniオラクル As String     '0：本番 1：テスト
     Public gstrIniCSV_READ_PATH As String
     Public gstrIniCSV_READ_PATHLast As String
