@@ -739,7 +739,7 @@ Public Class RptYD6021_Out
     ''' the sections to one, two or three lines.
     ''' </summary>
     Private Sub sub検索条件設定処理()
-        Dim dtbTilet_New As New DataTable
+        Dim dtbTitle_New As New DataTable
         Dim dtbsort As DataTable
         Dim strSORT As String = " POSY "
         Dim I As Integer
@@ -749,33 +749,33 @@ Public Class RptYD6021_Out
         Dim dr As DataRowView
         Dim strSubTotalName As String
 
-        Call subdtbTilet_New_Set(dtbTilet_New)
+        Call subdtbTitle_New_Set(dtbTitle_New)
 
         ' -1 stands for "no rows". Sub検索条件格納 adds one to intJ before every Rows.Add, so intJ
         ' always ends as the row count minus one.
         intJ = -1
-        Call Sub検索条件格納(dtbTilet_New, intJ)
+        Call Sub検索条件格納(dtbTitle_New, intJ)
 
         ' Sort orders only the view, not the table. The rows are copied in view order into a
         ' clone, so that Rows(I) in Sub検索条件設定 sees them in ascending POSY.
-        With dtbTilet_New.DefaultView
-            dtbsort = dtbTilet_New.Clone
+        With dtbTitle_New.DefaultView
+            dtbsort = dtbTitle_New.Clone
 
             .Sort = strSORT
-            For Each dr In dtbTilet_New.DefaultView
+            For Each dr In dtbTitle_New.DefaultView
                 dtbsort.ImportRow(dr.Row)
             Next
             ' The unsorted rows are dropped and the sorted copy takes their place. intJ still
             ' matches, because the copy holds the same number of rows.
-            dtbTilet_New.Clear()
-            dtbTilet_New = dtbsort
+            dtbTitle_New.Clear()
+            dtbTitle_New = dtbsort
         End With
 
-        Call Sub検索条件設定(dtbTilet_New, intJ)
+        Call Sub検索条件設定(dtbTitle_New, intJ)
 
         ' Only the local reference is dropped. The labels already hold the text copied from the
         ' table.
-        dtbTilet_New = Nothing
+        dtbTitle_New = Nothing
 
         '******************************************************************
         'ラジオボックス表示
@@ -997,7 +997,7 @@ Public Class RptYD6021_Out
     ''' Defines the condition table: display name, screen position used for sorting, From and To
     ''' texts, and whether the To side is printed.
     ''' </summary>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
         dtbtitle.Clear()
         dtbtitle.Columns.Add("NAME", GetType(String))
         dtbtitle.Columns.Add("POSY", GetType(Integer))
